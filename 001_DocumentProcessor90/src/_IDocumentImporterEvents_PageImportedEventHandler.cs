@@ -1,0 +1,7 @@
+namespace DocumentProcessor90 {
+    using System.Runtime.InteropServices;
+    
+    
+    [ComVisible(false)]
+    public delegate void _IDocumentImporterEvents_PageImportedEventHandler([In()] int PageNumber, [In()] int TotalPages, [In()] ref bool Cancel);
+}
