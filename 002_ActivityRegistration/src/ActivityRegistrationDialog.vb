@@ -258,9 +258,9 @@ Public Class ActivityRegistrationDialog
 
 					' Remove any assembly element with the same name.
 					Dim tempAssemblyElement As XmlElement =
-					 assemblyElement.SelectSingleNode("Assembly[@FullName='" & activityReference.AssemblyName & "']")
-					' This match is on the exact FullName, while the server lookup matches by
-					' substring.
+					 assemblyElement.SelectSingleNode("Assembly[FullName='" & activityReference.AssemblyName & "']")
+					' This match is on the exact FullName child element that CreateAssemblyElement
+					' writes, while the server lookup matches by substring.
 					If (tempAssemblyElement IsNot Nothing) Then assemblyElement.RemoveChild(tempAssemblyElement)
 
 					' Add the new assembly element.
@@ -326,11 +326,10 @@ Public Class ActivityRegistrationDialog
 
 		nameAttribute.InnerText = activityName
 		selectedAttribute.InnerText = "false"
-		' For AssemblyName "Abc" this gives "Abc.Abc.Abc.AbcActivtyProxy, " followed by the
-		' server's full assembly name. The text must match the proxy type name exactly as written
-		' here, spelling included.
+		' For AssemblyName "Abc" this gives "Abc.Abc.Abc.AbcActivityProxy, " followed by the
+		' server's full assembly name: the proxy type name in the registered assembly.
 		typeAttribute.InnerText = assemblyName & "." & assemblyName & "." & assemblyName & "." &
-		 assemblyName & "ActivtyProxy, " & activityReference.AssemblyName
+		 assemblyName & "ActivityProxy, " & activityReference.AssemblyName
 
 		activityElement.Attributes.Append(nameAttribute)
 		activityElement.Attributes.Append(selectedAttribute)
