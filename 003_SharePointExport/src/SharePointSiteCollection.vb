@@ -103,6 +103,57 @@ Public Class SharePointSite
         Return retVal
     End Function
 
+    Public Function GetListCollection() As SharePointListObject
+        Dim retVal As SharePointListObject = Nothing
+        Dim LoginURL As String = DecryptedURL
+        Try
+            If String.IsNullOrEmpty(Name) Or String.IsNullOrEmpty(LoginURL) Then
+                LfMessageBox.Show("There is no SharePoint site selected and configured.", "Error", LfMessageBoxConfiguration.Default)
+                Exit Try
+            Else
+                Cursor.Current = Cursors.WaitCursor
+
+                Using clientContext As New ClientContext(LoginURL)
+                    If AuthenticationMode = SharePointSite.LoginAuthenticationMode.Credentials Then
+                        clientContext.Credentials = Credentials()
+                    End If
+                    Dim site As Web = clientContext.Web
+                    clientContext.Load(site, Function(w As Web) w.Title)
+                    clientContext.Load(site.Lists)
+                    clientContext.ExecuteQuery()
+
+                    ' The site is the root; each library is a List item named after its root
+                    ' folder, so the node path matches the upload URL, and its folders follow.
+                    Dim siteObject As New SharePointListObject(site.Title, String.Empty, SharePointListObject.ObjectType.Site)
+                    For Each list As List In site.Lists
+                        Dim listObject As New SharePointListObject(list.RootFolder.Name, list.Title, SharePointListObject.ObjectType.List)
+                        AddFolders(clientContext, list.RootFolder, listObject)
+                        siteObject.Contents.Add(listObject)
+                    Next
+                    retVal = siteObject
+                    site = Nothing
+                End Using
+            End If
+
+        Catch ex As Exception
+            LfMessageBox.Show("Unable to access SharePoint site '" & LoginURL & "'. " & ex.Message, "Error", LfMessageBoxConfiguration.Default)
+        Finally
+            Cursor.Current = Cursors.Default
+        End Try
+
+        Return retVal
+    End Function
+
+    Private Sub AddFolders(ByVal clientContext As ClientContext, ByVal folder As Folder, ByVal parent As SharePointListObject)
+        clientContext.Load(folder.Folders)
+        clientContext.ExecuteQuery()
+        For Each subFolder As Folder In folder.Folders
+            Dim folderObject As New SharePointListObject(subFolder.Name, parent.LibraryName, SharePointListObject.ObjectType.Folder)
+            AddFolders(clientContext, subFolder, folderObject)
+            parent.Contents.Add(folderObject)
+        Next
+    End Sub
+
     Public Sub UploadDocumentContentStream(ByVal destination As SharePointDestination, ByVal document() As Byte, _
                                            ByVal fieldValues As FieldValueCollection, ByRef activityResults As ActivityResults)
         Dim loginURL As String = DecryptedURL
