@@ -112,12 +112,13 @@ Public Class FieldValuesControl
                 Return
             End If
 
-            ' The dialog works on a list built from the current values. Only on OK are its results
-            ' added, saved and redrawn.
+            ' The dialog works on a list built from the current values. Only on OK does its list,
+            ' which holds every field it kept, replace them, and is saved and redrawn.
             Using dlg As New EditFieldValuesDialog(_fieldValues.ToList, dest, site, Me.Context)
                 dlg.ShowDialog()
                 If dlg.DialogResult = DialogResult.OK Then
 
+                    _fieldValues.Clear()
                     _fieldValues.AddRange(dlg.FieldList)
 
                     'save new values

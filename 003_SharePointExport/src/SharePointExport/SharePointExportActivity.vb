@@ -408,6 +408,9 @@ Public Class SharePointExportActivity
                     Else
                         pageOutput = New SharePointDestination(siteDestination.LibraryName, siteDestination.FolderName, siteDestination.Filename & ", Page " & i.ToString & extension)
                     End If
+                    ' Each page follows the destination's if-the-file-exists choice.
+                    pageOutput.SiteName = siteDestination.SiteName
+                    pageOutput.FilenameOptions = siteDestination.FilenameOptions
 
                     expCtl.Annotate = exportSettings.IncludeAnnotations
                     expCtl.IncludeStickyNotes = exportSettings.IncludeStickyNotes
