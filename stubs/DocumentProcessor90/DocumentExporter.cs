@@ -68,10 +68,14 @@ namespace DocumentProcessor90 {
             using (var source = new Bitmap(imagePath)) {
                 int width = Math.Max(1, (int)((long)source.Width * Scale / 10000));
                 int height = Math.Max(1, (int)((long)source.Height * Scale / 10000));
-                var image = new Bitmap(width, height, PixelFormat.Format24bppRgb);
-                using (Graphics g = Graphics.FromImage(image)) g.DrawImage(source, 0, 0, width, height);
-                RotateFlipType[] turns = { RotateFlipType.RotateNoneFlipNone, RotateFlipType.Rotate90FlipNone, RotateFlipType.Rotate180FlipNone, RotateFlipType.Rotate270FlipNone };
-                image.RotateFlip(turns[(int)Rotation]);
+                bool quarterTurn = Rotation == Image_Rotation_Amount.ROTATION_DEGREES_90 || Rotation == Image_Rotation_Amount.ROTATION_DEGREES_270;
+                var image = new Bitmap(quarterTurn ? height : width, quarterTurn ? width : height, PixelFormat.Format24bppRgb);
+                using (Graphics g = Graphics.FromImage(image)) {
+                    // Drawn turned rather than with Bitmap.RotateFlip, which crashes libgdiplus here.
+                    g.TranslateTransform(image.Width / 2f, image.Height / 2f);
+                    g.RotateTransform((int)Rotation * 90);
+                    g.DrawImage(source, -width / 2f, -height / 2f, width, height);
+                }
                 return image;
             }
         }

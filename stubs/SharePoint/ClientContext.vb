@@ -134,8 +134,10 @@ Namespace Microsoft.SharePoint.Client
             End Get
         End Property
 
+        ''' <summary>A query that uses the root folder fails when the list does not exist.</summary>
         Public ReadOnly Property RootFolder As Folder
             Get
+                Context.AddPending(AddressOf Retrieve)
                 Return New Folder(Context, _folder)
             End Get
         End Property
