@@ -10,7 +10,7 @@ Public Class LicenseDialog
             If license.Status = LicenseStatus.Valid Then
                 StatusLabel.Text = "This activity is licensed."
             Else
-                StatusLabel.Text = "This activity is not licensed (licence status: " & license.Status.ToString() & ")."
+                StatusLabel.Text = "This activity is not licensed (license status: " & license.Status.ToString() & ")."
             End If
         End Using
     End Sub

@@ -271,8 +271,8 @@ Public Class DesignerTests
         File.WriteAllText(ActivityLicense.LicenseFile, "A-STORED-CODE")
         ModalDialogs.Run(AddressOf panel.EditProperty, readStatus)
 
-        Assert.Equal({"This activity is not licensed (licence status: NotValidated).",
-                      "This activity is not licensed (licence status: InvalidSignature)."}, shown)
+        Assert.Equal({"This activity is not licensed (license status: NotValidated).",
+                      "This activity is not licensed (license status: InvalidSignature)."}, shown)
     End Sub
 
     <Fact>
