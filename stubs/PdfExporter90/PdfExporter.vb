@@ -78,8 +78,8 @@ Namespace PdfExporter90
                             (number + 1) & " 0 R >> >> /Contents " & (number + 2) & " 0 R >>")
                 WriteObject("<< /Type /XObject /Subtype /Image /Width " & width & " /Height " & height &
                             " /ColorSpace /DeviceRGB /BitsPerComponent 8 /Filter /DCTDecode /Length " & jpeg.Length & " >>", jpeg)
-                WriteObject("<< /Length " & ("q " & width & " 0 0 " & height & " 0 0 cm /Im0 Do Q").Length & " >>",
-                            Encoding.ASCII.GetBytes("q " & width & " 0 0 " & height & " 0 0 cm /Im0 Do Q"))
+                Dim content As String = "q " & width & " 0 0 " & height & " 0 0 cm /Im0 Do Q"
+                WriteObject("<< /Length " & content.Length & " >>", Encoding.ASCII.GetBytes(content))
             Next
             Dim xref As Long = _pdf.Length
             Write("xref" & vbLf & "0 " & (_offsets.Count + 1) & vbLf & "0000000000 65535 f " & vbLf)
