@@ -30,18 +30,16 @@ Namespace LFSO90Lib
             If Not File.Exists(infoFile) Then Throw New Exception("Entry " & id & " does not exist.")
             Dim info() As String = File.ReadAllLines(infoFile)
             Dim name As String = If(info.Length > 1, info(1), String.Empty)
-            If info(0).Trim() = "Document" Then Return New LFDocument(id, name, entryFolder)
-            Return New LFEntry(id, name, Entry_Type.ETFolder)
+            If info(0).Trim() = "Document" Then Return New LFDocument(name, entryFolder)
+            Return New LFEntry(name, Entry_Type.ETFolder)
         End Function
     End Class
 
     Public Class LFEntry
-        Public ReadOnly Property ID As Integer
         Public ReadOnly Property Name As String
         Public ReadOnly Property EntryType As Entry_Type
 
-        Public Sub New(ByVal id As Integer, ByVal name As String, ByVal type As Entry_Type)
-            Me.ID = id
+        Public Sub New(ByVal name As String, ByVal type As Entry_Type)
             Me.Name = name
             EntryType = type
         End Sub
@@ -53,8 +51,8 @@ Namespace LFSO90Lib
 
         Private ReadOnly _folder As String
 
-        Public Sub New(ByVal id As Integer, ByVal name As String, ByVal folder As String)
-            MyBase.New(id, name, Entry_Type.ETDocument)
+        Public Sub New(ByVal name As String, ByVal folder As String)
+            MyBase.New(name, Entry_Type.ETDocument)
             _folder = folder
             Pages = New LFDocumentPages(folder)
         End Sub
