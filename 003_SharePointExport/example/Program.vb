@@ -54,6 +54,8 @@ Public Class PropertyPane
         _panels = _proxy.CreateEditPanels()
         For Each panel As Laserfiche.UI.EditPanel.EditPanelControlBase In _panels
             pane.Controls.Add(New Label With {.Text = panel.Context.PropertyDescriptor.DisplayName, .Font = New Font(Font, FontStyle.Bold), .AutoSize = True})
+            ' Keeps a self-sizing panel at least at its designed size, as Windows Forms does.
+            If panel.AutoSize Then panel.MinimumSize = panel.Size
             pane.Controls.Add(panel)
         Next
         pane.Controls.Add(_validationLabel)

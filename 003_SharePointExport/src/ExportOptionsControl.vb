@@ -115,7 +115,7 @@ Public Class ExportOptionsControl
     Private Sub ScaleTrackBar_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleTrackBar.ValueChanged
         If _availableForEdit Then SaveValue()
     End Sub
-    Private Sub ScaleTrackBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleTrackBar.Scroll
+    Private Sub ScaleTrackBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleTrackBar.Scroll, ScaleTrackBar.ValueChanged
         ' Trackbar runs 1 to 20 in 5% steps, e.g. 20 shows 100%.
         ScaleLabel.Text = (ScaleTrackBar.Value * 5).ToString & "%"
     End Sub

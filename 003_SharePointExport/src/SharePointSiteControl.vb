@@ -106,20 +106,19 @@ Public Class SharePointSiteControl
 
 #Region "User Interface Changes"
     Private Sub SiteComboBox_SelectedValueChanged(sender As Object, e As System.EventArgs) Handles SiteComboBox.SelectedValueChanged
-        If _availableForEdit Then
-            If SiteComboBox.SelectedItem = "Manage SharePoint sites..." Then
-                EditProperty()
-            Else
-                _selectedSite = _siteCollection.Item(SiteComboBox.SelectedItem)
-                ' URL and user name are stored encrypted and are decrypted only for display.
-                UrlLabel.Text = Encryption.DecryptData(_selectedSite.URL)
-                AuthenticationLabel.Text = IIf(_selectedSite.AuthenticationMode = SharePointSite.LoginAuthenticationMode.DefaultMode, "Default", "Use Credentials")
-                UsernameLabel.Text = IIf(_selectedSite.AuthenticationMode = SharePointSite.LoginAuthenticationMode.DefaultMode, String.Empty, Encryption.DecryptData(_selectedSite.UserName))
-                ' The user name row applies only to Credentials mode.
-                UsernameLabel.Visible = _selectedSite.AuthenticationMode = SharePointSite.LoginAuthenticationMode.Credentials
-                Label2.Visible = _selectedSite.AuthenticationMode = SharePointSite.LoginAuthenticationMode.Credentials
-                SaveValue()
-            End If
+        ' While the list is rebuilt, only the details of the stored site are shown.
+        If SiteComboBox.SelectedItem = "Manage SharePoint sites..." Then
+            If _availableForEdit Then EditProperty()
+        ElseIf SiteComboBox.SelectedItem IsNot Nothing Then
+            If _availableForEdit Then _selectedSite = _siteCollection.Item(SiteComboBox.SelectedItem)
+            ' URL and user name are stored encrypted and are decrypted only for display.
+            UrlLabel.Text = Encryption.DecryptData(_selectedSite.URL)
+            AuthenticationLabel.Text = IIf(_selectedSite.AuthenticationMode = SharePointSite.LoginAuthenticationMode.DefaultMode, "Default", "Use Credentials")
+            UsernameLabel.Text = IIf(_selectedSite.AuthenticationMode = SharePointSite.LoginAuthenticationMode.DefaultMode, String.Empty, Encryption.DecryptData(_selectedSite.UserName))
+            ' The user name row applies only to Credentials mode.
+            UsernameLabel.Visible = _selectedSite.AuthenticationMode = SharePointSite.LoginAuthenticationMode.Credentials
+            Label2.Visible = _selectedSite.AuthenticationMode = SharePointSite.LoginAuthenticationMode.Credentials
+            If _availableForEdit Then SaveValue()
         End If
     End Sub
     Private Sub TestLinkLabel_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles TestLinkLabel.LinkClicked

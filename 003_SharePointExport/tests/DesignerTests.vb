@@ -103,7 +103,8 @@ Public Class DesignerTests
 
     <Fact>
     Public Sub PickingASiteShowsItAndRefreshRereadsTheSitesFile()
-        ObjectSerializer.WriteToFile(New SharePointSiteCollection From {TeamSite(), TeamSite("Other")}, String.Empty)
+        Dim other As New SharePointSite With {.Name = "Other", .URL = Encryption.EncryptData("http://localhost/Other")}
+        ObjectSerializer.WriteToFile(New SharePointSiteCollection From {TeamSite(), other}, String.Empty)
         Dim proxy As New SharePointExportActivityProxy()
         Dim panel As SharePointSiteControl = ShowPanel(Of SharePointSiteControl)(proxy)
         Dim combo As ComboBox = ModalDialogs.Find(Of ComboBox)(panel, "SiteComboBox")
@@ -111,16 +112,34 @@ Public Class DesignerTests
         combo.SelectedItem = "Other"
 
         Assert.Equal("Other", Site(proxy).Name)
-        Assert.Equal("http://localhost/Team", ModalDialogs.Find(Of Label)(panel, "UrlLabel").Text)
-        Assert.Equal("Use Credentials", ModalDialogs.Find(Of Label)(panel, "AuthenticationLabel").Text)
-        Assert.Equal("alice", ModalDialogs.Find(Of Label)(panel, "UsernameLabel").Text)
+        Assert.Equal({"http://localhost/Other", "Default", "False"}, SiteDetails(panel))
 
-        ObjectSerializer.WriteToFile(New SharePointSiteCollection From {TeamSite(), TeamSite("Other"), TeamSite("Third")}, String.Empty)
+        ModalDialogs.Run(Sub() combo.SelectedItem = "Manage SharePoint sites...",
+            Sub(sites As Form)
+                ModalDialogs.Find(Of ListView)(sites, "SitesListView").Items(0).Selected = True
+                ModalDialogs.Find(Of Button)(sites, "OKButton").PerformClick()
+            End Sub)
+
+        Assert.Equal("Team", Site(proxy).Name)
+        Assert.Equal({"http://localhost/Team", "Use Credentials", "True", "alice"}, SiteDetails(panel))
+
+        ObjectSerializer.WriteToFile(New SharePointSiteCollection From {TeamSite(), other, TeamSite("Third")}, String.Empty)
         ModalDialogs.Find(Of Button)(panel, "RefreshButton").PerformClick()
 
         Assert.Contains("Third", combo.Items.Cast(Of String)())
-        Assert.Equal("Other", combo.SelectedItem)
+        Assert.Equal("Team", combo.SelectedItem)
     End Sub
+
+    ''' <summary>
+    ''' The URL, the authentication and whether the user row shows, then the user name where it does.
+    ''' </summary>
+    Private Shared Function SiteDetails(ByVal panel As SharePointSiteControl) As String()
+        Dim user As Label = ModalDialogs.Find(Of Label)(panel, "UsernameLabel")
+        Dim details As New List(Of String) From {ModalDialogs.Find(Of Label)(panel, "UrlLabel").Text,
+            ModalDialogs.Find(Of Label)(panel, "AuthenticationLabel").Text, user.Visible.ToString()}
+        If user.Visible Then details.Add(user.Text)
+        Return details.ToArray()
+    End Function
 
     <Fact>
     Public Sub TestingAccessReportsSuccessOrFailure()
@@ -280,7 +299,7 @@ Public Class DesignerTests
         Assert.Equal({"The SharePoint site must be selected and configured.", "The destination folder must be specified.",
                       "The destination filename must be specified."}, New SharePointExportActivityProxy().Validate())
         Dim proxy As SharePointExportActivityProxy = ConfiguredProxy()
-        proxy.ExportOptions = ObjectSerializer.Serialize(New ExportOptions With {.Format = "Text"})
+        proxy.ExportOptions = ObjectSerializer.Serialize(New ExportOptions With {.Format = "Text", .ImageScale = 7500})
         proxy.Success = True
         Assert.Empty(proxy.Validate())
 
@@ -295,6 +314,12 @@ Public Class DesignerTests
         Next
         Assert.Equal({proxy.SharePointSite, proxy.Destination, proxy.FieldValues, proxy.ExportOptions, proxy.LicenseDialog, True},
                      {activity.SharePointSite, activity.Destination, activity.FieldValues, activity.ExportOptions, activity.LicenseDialog, activity.Success})
+
+        ObjectSerializer.WriteToFile(New SharePointSiteCollection From {TeamSite()}, String.Empty)
+        Dim sitePanel As SharePointSiteControl = ShowPanel(Of SharePointSiteControl)(reloaded)
+        Assert.Equal({"http://localhost/Team", "Use Credentials", "True", "alice"}, SiteDetails(sitePanel))
+        Dim optionsPanel As ExportOptionsControl = sitePanel.Parent.Controls.OfType(Of ExportOptionsControl)().Single()
+        Assert.Equal("75%", ModalDialogs.Find(Of Label)(optionsPanel, "ScaleLabel").Text)
     End Sub
 
 End Class
