@@ -13,7 +13,7 @@ Public Class Encryption
     Public Shared Function EncryptData(ByVal text As String) As Byte()
         Using algorithm As Aes = Aes.Create()
             algorithm.Key = Key
-            Dim data() As Byte = Encoding.UTF8.GetBytes(If(text, String.Empty))
+            Dim data() As Byte = Encoding.UTF8.GetBytes(text)
             Dim encrypted() As Byte = algorithm.CreateEncryptor().TransformFinalBlock(data, 0, data.Length)
             Return algorithm.IV.Concat(encrypted).ToArray()
         End Using

@@ -126,6 +126,8 @@ Public Class SharePointSite
                     ' folder, so the node path matches the upload URL, and its folders follow.
                     Dim siteObject As New SharePointListObject(site.Title, String.Empty, SharePointListObject.ObjectType.Site)
                     For Each list As List In site.Lists
+                        clientContext.Load(list.RootFolder)
+                        clientContext.ExecuteQuery()
                         Dim listObject As New SharePointListObject(list.RootFolder.Name, list.Title, SharePointListObject.ObjectType.List)
                         AddFolders(clientContext, list.RootFolder, listObject)
                         siteObject.Contents.Add(listObject)

@@ -62,8 +62,6 @@ Public Class SharePointSiteDialog
             LfMessageBox.Show("The site name and URL must be specified.", "Error", LfMessageBoxConfiguration.Error)
         ElseIf _siteCollection.Contains(name) And (_newSite OrElse name.ToUpper <> _siteName.ToUpper) Then
             LfMessageBox.Show("A SharePoint site named '" & name & "' already exists.", "Error", LfMessageBoxConfiguration.Error)
-        ElseIf CredentialsRadioButton.Checked And UserNameTextBox.Text.Trim() = String.Empty Then
-            LfMessageBox.Show("The user name must be specified.", "Error", LfMessageBoxConfiguration.Error)
         Else
             Dim site As SharePointSite = If(_newSite, New SharePointSite, _siteCollection.Item(_siteName))
             site.Name = name

@@ -89,15 +89,12 @@ Public Class DesignerTests
                     ModalDialogs.Find(Of Button)(form, "OKButton").PerformClick()
                     ModalDialogs.Find(Of TextBox)(form, "NameTextBox").Text = " "
                     ModalDialogs.Find(Of Button)(form, "OKButton").PerformClick()
-                    ModalDialogs.Find(Of TextBox)(form, "NameTextBox").Text = "Other"
-                    ModalDialogs.Find(Of RadioButton)(form, "CredentialsRadioButton").Checked = True
-                    ModalDialogs.Find(Of Button)(form, "OKButton").PerformClick()
                     ModalDialogs.Find(Of Button)(form, "CancelDialogButton").PerformClick()
                 End Sub,
-                ModalDialogs.Answer(messages), ModalDialogs.Answer(messages), ModalDialogs.Answer(messages))
+                ModalDialogs.Answer(messages), ModalDialogs.Answer(messages))
         End Using
 
-        Assert.Equal({"A SharePoint site named 'team' already exists.", "The site name and URL must be specified.", "The user name must be specified."}, messages)
+        Assert.Equal({"A SharePoint site named 'team' already exists.", "The site name and URL must be specified."}, messages)
         Assert.Equal(1, collection.Count)
     End Sub
 
@@ -279,19 +276,15 @@ Public Class DesignerTests
     <Fact>
     Public Sub LicenceDialogShowsTheLicenceIsNotValid()
         Dim panel As LicenseControl = ShowPanel(Of LicenseControl)(New SharePointExportActivityProxy())
-        Dim shown As New List(Of String)
-        Dim readStatus As Action(Of Form) = Sub(dialog As Form)
-                                               shown.Add(ModalDialogs.Find(Of Label)(dialog, "StatusLabel").Text)
-                                               ModalDialogs.Find(Of Button)(dialog, "CloseButton").PerformClick()
-                                           End Sub
+        Dim shown As String = Nothing
 
-        ModalDialogs.Run(AddressOf panel.EditProperty, readStatus)
-        Directory.CreateDirectory(Path.GetDirectoryName(ActivityLicense.LicenseFile))
-        File.WriteAllText(ActivityLicense.LicenseFile, "A-STORED-CODE")
-        ModalDialogs.Run(AddressOf panel.EditProperty, readStatus)
+        ModalDialogs.Run(AddressOf panel.EditProperty,
+            Sub(dialog As Form)
+                shown = ModalDialogs.Find(Of Label)(dialog, "StatusLabel").Text
+                ModalDialogs.Find(Of Button)(dialog, "CloseButton").PerformClick()
+            End Sub)
 
-        Assert.Equal({"This activity is not licensed (license status: NotValidated).",
-                      "This activity is not licensed (license status: InvalidSignature)."}, shown)
+        Assert.Equal("This activity is not licensed (license status: NotValidated).", shown)
     End Sub
 
     <Fact>

@@ -56,7 +56,7 @@ Namespace Microsoft.SharePoint.Client
         Friend Shared Function MapUrl(ByVal url As String) As String
             Dim address As New Uri(url)
             Dim root As String = If(Environment.GetEnvironmentVariable("SHAREPOINT_ROOT"), String.Empty)
-            Return Path.Combine(root, address.Host & Uri.UnescapeDataString(address.AbsolutePath).TrimEnd("/"c))
+            Return Path.Combine(root, address.Host & Uri.UnescapeDataString(address.PathAndQuery & address.Fragment).TrimEnd("/"c))
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -206,7 +206,7 @@ Namespace Microsoft.SharePoint.Client
 
         Public ReadOnly Property Files As FileCollection
             Get
-                Return New FileCollection(Context, _folder)
+                Return New FileCollection(Context)
             End Get
         End Property
 
@@ -240,24 +240,16 @@ Namespace Microsoft.SharePoint.Client
     Public Class FileCollection
         Inherits ClientObject
 
-        Private ReadOnly _folder As String
-
-        Friend Sub New(ByVal context As ClientContext, ByVal folder As String)
+        Friend Sub New(ByVal context As ClientContext)
             MyBase.New(context)
-            _folder = folder
         End Sub
 
-        ''' <summary>Url is absolute or relative to this folder.</summary>
+        ''' <summary>Url is absolute; the file is written over any that is there.</summary>
         Public Function Add(ByVal parameters As FileCreationInformation) As File
-            Dim target As String = If(parameters.Url.Contains("://"), ClientContext.MapUrl(parameters.Url), Path.Combine(_folder, parameters.Url))
+            Dim target As String = ClientContext.MapUrl(parameters.Url)
             Dim content As New MemoryStream()
             parameters.ContentStream.CopyTo(content)
-            Dim overwrite As Boolean = parameters.Overwrite
-            Context.AddPending(
-                Sub()
-                    If IO.File.Exists(target) AndAlso Not overwrite Then Throw New ServerException("A file with the name " & target & " already exists.")
-                    IO.File.WriteAllBytes(target, content.ToArray())
-                End Sub)
+            Context.AddPending(Sub() IO.File.WriteAllBytes(target, content.ToArray()))
             Return New File(Context, target)
         End Function
     End Class
