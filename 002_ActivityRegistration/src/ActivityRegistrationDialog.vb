@@ -78,6 +78,7 @@ Public Class ActivityRegistrationDialog
 	Private Function RegisterActivityOnServer(ByVal updateLayout As Boolean) As Boolean
 
 		Dim result As Boolean = False
+		Dim connection As WorkflowConnection = Nothing
 
 		Cursor.Current = Cursors.WaitCursor
 
@@ -94,7 +95,7 @@ Public Class ActivityRegistrationDialog
 			End If
 
 			' Connect to the Workflow Server.
-			Dim connection As WorkflowConnection =
+			connection =
 			 WorkflowConnection.CreateConnection(ServerNameTextBox.Text, "Altador Toolkit Activity Registration")
 
 			' Remove any earlier reference to the assembly.
@@ -110,9 +111,6 @@ Public Class ActivityRegistrationDialog
 			' Create a new assembly reference for the Workflow Server.
 			Dim activityReference As CustomActivityReference = connection.Server.CreateCustomActivityAssemblyReference(assemblyLocation)
 
-			' Clean up.
-			connection.Disconnect()
-
 			If (updateLayout) Then
 				result = UpdateLayoutFile(activityReference)
 			Else
@@ -123,7 +121,9 @@ Public Class ActivityRegistrationDialog
 			MessageBox.Show("Unable to register activity. " & ex.Message,
 							"Error", MessageBoxButtons.OK)
 		Finally
-			' Restored in Finally so the wait cursor clears on failure as well as on success.
+			' Clean up. The connection is closed and the wait cursor cleared on failure as well as
+			' on success.
+			If (connection IsNot Nothing) Then connection.Disconnect()
 			Cursor.Current = Cursors.Default
 		End Try
 
@@ -138,6 +138,7 @@ Public Class ActivityRegistrationDialog
 	Private Function ReadRegistrationFromServer(ByVal updateLayout As Boolean) As Boolean
 
 		Dim result As Boolean = False
+		Dim connection As WorkflowConnection = Nothing
 
 		Cursor.Current = Cursors.WaitCursor
 
@@ -145,7 +146,7 @@ Public Class ActivityRegistrationDialog
 			Dim assemblyName As String = My.Settings.AssemblyName
 
 			' Connect to the Workflow Server.
-			Dim connection As WorkflowConnection =
+			connection =
 			 WorkflowConnection.CreateConnection(ServerNameTextBox.Text, "Altador Toolkit Activity Registration")
 
 			' Find the registered assembly and create a reference for the Workflow Designer from it.
@@ -158,9 +159,6 @@ Public Class ActivityRegistrationDialog
 					Exit For
 				End If
 			Next
-
-			' Clean up.
-			connection.Disconnect()
 
 			' Check if a reference was created.
 			If (activityReference Is Nothing) Then
@@ -179,6 +177,8 @@ Public Class ActivityRegistrationDialog
 			MessageBox.Show("Unable to register activity. " & ex.Message,
 							"Error", MessageBoxButtons.OK)
 		Finally
+			' Clean up.
+			If (connection IsNot Nothing) Then connection.Disconnect()
 			Cursor.Current = Cursors.Default
 		End Try
 
@@ -235,7 +235,8 @@ Public Class ActivityRegistrationDialog
 				Dim assemblyElement As XmlNode = doc.SelectSingleNode(My.Settings.AssembliesNode)
 				Dim toolboxElement As XmlNode = doc.SelectSingleNode(My.Settings.ToolboxNode)
 
-				' If either section is missing, nothing is changed and the file is not saved.
+				' If either section is missing, nothing is changed, the file is not saved and the
+				' failure is shown.
 				If (toolboxElement IsNot Nothing AndAlso assemblyElement IsNot Nothing) Then
 
 					' Get or create the Altador Toolkit element in the toolbox.
@@ -268,6 +269,8 @@ Public Class ActivityRegistrationDialog
 					doc.Save(layoutFileLocation)
 
 					result = True
+				Else
+					Throw New Exception("The assemblies or toolbox section is missing.")
 				End If
 
 			Catch ex As Exception

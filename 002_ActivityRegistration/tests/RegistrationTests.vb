@@ -134,6 +134,10 @@ Public Class RegistrationTests
     Public Sub FailuresAreShownInAMessage()
         Assert.Equal({"Unable to register activity. Unable to connect to Workflow Server 'nowhere'."}, Register("ServerOnlyRadioButton", "nowhere"))
 
+        File.WriteAllText(_layoutFile, "<Layout><Assemblies /></Layout>")
+        Assert.Equal({"Unable to register activity. Unable to update Workflow Designer layout file. The assemblies or toolbox section is missing."},
+                     Register("RegisterBothRadioButton"))
+
         File.Delete(_layoutFile)
         Assert.StartsWith("Unable to register activity. Workflow Designer layout file not found at '", Register("RegisterBothRadioButton").Single())
 
