@@ -111,11 +111,11 @@ Public Class DestinationOptionsControl
             SuspendLayout()
 
             Try
-                _options = ObjectSerializer.Deserialize(Of SharePointDestination)(CStr(Value))
                 ' Edits stay disabled while the controls are filled, so the ValueChanged raised by
                 ' setting FilenameTextBox.Value does not save a half-loaded destination. If a
                 ' later step throws, this stays False and changes are not saved.
                 _availableForEdit = False
+                _options = ObjectSerializer.Deserialize(Of SharePointDestination)(CStr(Value))
                 FolderTextBox.Text = _options.FolderName
                 FilenameTextBox.Context = Context
                 FilenameTextBox.ShowTokenButton = True

@@ -126,11 +126,11 @@ Public Class ExportOptionsControl
         If (Me.Context IsNot Nothing) AndAlso (TypeOf Me.Context.Instance Is Global.SharePointExport.SharePointExport.SharePointExport.SharePointExportActivityProxy) Then
             Me.SuspendLayout()
             Try
-                'Get value
-                _options = ObjectSerializer.Deserialize(Of ExportOptions)(CStr(Value))
                 ' Handlers fired by the assignments below must not save until every control is
                 ' set. If any step throws, this stays False and later edits are not saved.
                 _availableForEdit = False
+                'Get value
+                _options = ObjectSerializer.Deserialize(Of ExportOptions)(CStr(Value))
 
                 'Set UI values
                 If _options.Format = "Text" Then

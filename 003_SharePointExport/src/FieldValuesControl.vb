@@ -78,8 +78,9 @@ Public Class FieldValuesControl
             Else
                 For Each fieldValue As FieldValue In _fieldValues ' There are fields specified already
                     ' For Name "Title" and Value "Q3" this adds "\b Title:\b0   Q3 \line ", a bold
-                    ' name, its value and a line break.
-                    rtfText += "\b " & fieldValue.Name & ":\b0   " & fieldValue.Value & " \line "
+                    ' name, its value and a line break. Backslashes and braces are escaped for RTF.
+                    rtfText += "\b " & fieldValue.Name.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & ":\b0   " &
+                        fieldValue.Value.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & " \line "
                 Next
                 Me.PanelRichTextBox.Rtf = "{\rtf1\ansi " & rtfText & "}"
                 Me.PanelRichTextBox.Visible = True
@@ -155,10 +156,12 @@ Public Class FieldValuesControl
     End Sub
 
     Private Sub FieldValuesControl_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        System.Windows.Forms.TextRenderer.DrawText(e.Graphics, "Click here to set" & Environment.NewLine & "field values.", _
-                                    New Font("Microsoft Sans Serif", 8.25F, FontStyle.Regular), _
-                                    New Rectangle(0, 0, Me.Width, Me.Height), Color.Black, _
-                                    TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+        Using promptFont As New Font("Microsoft Sans Serif", 8.25F, FontStyle.Regular)
+            System.Windows.Forms.TextRenderer.DrawText(e.Graphics, "Click here to set" & Environment.NewLine & "field values.", _
+                                        promptFont, _
+                                        New Rectangle(0, 0, Me.Width, Me.Height), Color.Black, _
+                                        TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+        End Using
     End Sub
 
 #End Region

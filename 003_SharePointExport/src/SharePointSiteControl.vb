@@ -135,7 +135,9 @@ Public Class SharePointSiteControl
         Else
             ' Index -1 means no selection. The list style has no text area, so this placeholder is
             ' the only hint shown.
-            e.Graphics.DrawString("Select a SharePoint site", New Font(e.Font, FontStyle.Italic), Brushes.Gray, e.Bounds)
+            Using italicFont As New Font(e.Font, FontStyle.Italic)
+                e.Graphics.DrawString("Select a SharePoint site", italicFont, Brushes.Gray, e.Bounds)
+            End Using
         End If
         ' If the ComboBox has focus, draw a focus rectangle around the selected item.
         e.DrawFocusRectangle()

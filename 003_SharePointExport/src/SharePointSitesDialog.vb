@@ -111,6 +111,8 @@ Public Class SharePointSitesDialog
   ''' </summary>
   Private Sub RefreshListView()
     Try
+      ' Kept before the clear, whose deselection empties _selectedSiteName.
+      Dim siteNameToSelect As String = _selectedSiteName
       SitesListView.SuspendLayout()
       SitesListView.Items.Clear()
 
@@ -129,7 +131,7 @@ Public Class SharePointSitesDialog
         ' Selecting the row raises SelectedIndexChanged, which sets _selectedSiteName and the
         ' buttons again. With MultiSelect off, only one row can stay selected, so if two sites
         ' share a name the later one wins.
-        If site.Name = _selectedSiteName Then
+        If site.Name = siteNameToSelect Then
           listViewItem.Selected = True
         End If
       Next

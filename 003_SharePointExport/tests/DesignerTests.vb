@@ -271,6 +271,11 @@ Public Class DesignerTests
         ModalDialogs.Find(Of ComboBox)(panel, "FormatComboBox").SelectedItem = "PDF (color/grayscale)"
         Assert.Equal(190, panel.Height)
         Assert.False(ModalDialogs.Find(Of TrackBar)(panel, "ScaleTrackBar").Enabled)
+
+        Dim unreadable As New SharePointExportActivityProxy With {.ExportOptions = "unreadable"}
+        ModalDialogs.Run(Sub() panel.Context = New Laserfiche.Custom.Activities.Design.PropertyContext(unreadable, "ExportOptions"), Sub(box As Form) box.Close())
+        ModalDialogs.Find(Of RadioButton)(panel, "TextRadioButton").PerformClick()
+        Assert.Equal("unreadable", unreadable.ExportOptions)
     End Sub
 
     <Fact>

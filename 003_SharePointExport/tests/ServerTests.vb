@@ -73,7 +73,7 @@ Public Class ServerTests
         Dim tiffResults As ActivityResults = Export("ExportDocument", ".tif", DocumentProcessor90.Document_Format.DOCUMENT_FORMAT_TIFFLZW, New ExportOptions())
 
         Assert.Empty(textResults.ErrorList.Concat(tiffResults.ErrorList))
-        Assert.Equal("Invoice twelve caf?" & Environment.NewLine & "page two", File.ReadAllText(Invoices("Inv.txt")))
+        Assert.Equal("Invoice twelve café" & Environment.NewLine & "page two", File.ReadAllText(Invoices("Inv.txt")))
         Assert.Equal({73, 73, 42}, File.ReadAllBytes(Invoices("Inv.tif")).Take(3).Select(Function(b) CInt(b)))
     End Sub
 

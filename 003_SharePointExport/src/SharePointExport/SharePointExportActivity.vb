@@ -351,10 +351,9 @@ Public Class SharePointExportActivity
                 ' copy.
                 siteDestination.Filename &= extension
 
-                ' The text export is converted to bytes as ASCII, so any character outside ASCII
-                ' is uploaded as "?".
+                ' The text export is converted to bytes as UTF-8.
                 If format = DocumentProcessor90.Document_Format.DOCUMENT_FORMAT_TEXT Then
-                    selectedSite.UploadDocumentContentStream(siteDestination, System.Text.Encoding.ASCII.GetBytes(expCtl.Export), fieldValueList, taskResults)
+                    selectedSite.UploadDocumentContentStream(siteDestination, System.Text.Encoding.UTF8.GetBytes(expCtl.Export), fieldValueList, taskResults)
                 Else
                     selectedSite.UploadDocumentContentStream(siteDestination, expCtl.Export, fieldValueList, taskResults)
                 End If
