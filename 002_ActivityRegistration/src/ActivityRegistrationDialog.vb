@@ -240,22 +240,22 @@ Public Class ActivityRegistrationDialog
 				If (toolboxElement IsNot Nothing AndAlso assemblyElement IsNot Nothing) Then
 
 					' Get or create the Altador Toolkit element in the toolbox.
-					Dim qfticheElement As XmlNode = toolboxElement.SelectSingleNode(My.Settings.AltadorNode)
-					If (qfticheElement Is Nothing) Then
+					Dim altadorElement As XmlNode = toolboxElement.SelectSingleNode(My.Settings.AltadorNode)
+					If (altadorElement Is Nothing) Then
 						' The category is created only on the first run; later runs reuse the
 						' existing one.
-						qfticheElement = toolboxElement.AppendChild(CreateAltadorNode(doc))
+						altadorElement = toolboxElement.AppendChild(CreateAltadorNode(doc))
 					End If
 
 					' Remove the current registered activity with the same name.
 					Dim activityElement As XmlElement =
-					 qfticheElement.SelectSingleNode("Activity[@Name='" & My.Settings.DisplayName & "']")
+					 altadorElement.SelectSingleNode("Activity[@Name='" & My.Settings.DisplayName & "']")
 					' Removing before appending keeps a single entry for this activity when the
 					' tool is run again.
-					If (activityElement IsNot Nothing) Then qfticheElement.RemoveChild(activityElement)
+					If (activityElement IsNot Nothing) Then altadorElement.RemoveChild(activityElement)
 
-					' Add the new activity to the Altador Tookit element.
-					qfticheElement.AppendChild(CreateActivityElement(doc, activityReference))
+					' Add the new activity to the Altador Toolkit element.
+					altadorElement.AppendChild(CreateActivityElement(doc, activityReference))
 
 					' Remove any assembly element with the same name.
 					Dim tempAssemblyElement As XmlElement =

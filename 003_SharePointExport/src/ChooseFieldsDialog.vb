@@ -45,7 +45,7 @@ Public Class ChooseFieldsDialog
         Me.Close()
     End Sub
 
-    Private Sub SelectCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SelectAllCheckBox.CheckedChanged
+    Private Sub SelectAllCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SelectAllCheckBox.CheckedChanged
         ' The flag flips on every change instead of reading the box, so it matches the box only
         ' because both start unchecked.
         _allChecked = Not _allChecked

@@ -74,13 +74,13 @@ Public Class DestinationOptionsControl
     ''' <param name="e">The <see cref="System.EventArgs" /> instance containing the event data.</param>
     Private Sub ExploreButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExploreButton.Click
         Try
-            Dim selectedSite1 As SharePointSite = SelectedSite
+            Dim site As SharePointSite = SelectedSite
 
             ' An empty site name means no site has been set on the activity.
-            If String.IsNullOrEmpty(selectedSite1.Name) Then
+            If String.IsNullOrEmpty(site.Name) Then
                 LfMessageBox.Show("There is no SharePoint site selected and configured.", "Error", LfMessageBoxConfiguration.Ok)
             Else
-                Using destinationBrowserDialog As SharePointBrowserDialog = New SharePointBrowserDialog(selectedSite1, _options)
+                Using destinationBrowserDialog As SharePointBrowserDialog = New SharePointBrowserDialog(site, _options)
 
                     ' If the site cannot be reached, no dialog is shown and nothing is saved.
                     If destinationBrowserDialog.IsSiteAvailable Then

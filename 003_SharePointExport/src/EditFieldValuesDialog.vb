@@ -17,13 +17,13 @@ Public Class EditFieldValuesDialog
 
 #Region "Constructor"
 
-    Public Sub New(fvList As List(Of FieldValue), destination As SharePointDestination, site As SharePointSite, context As ITypeDescriptorContext)
+    Public Sub New(fieldValues As List(Of FieldValue), destination As SharePointDestination, site As SharePointSite, context As ITypeDescriptorContext)
 
         ' This call is required by the designer.
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        _fieldValueList = fvList
+        _fieldValueList = fieldValues
         _context = context
         _destination = destination
         _selectedSite = site
@@ -135,7 +135,7 @@ Public Class EditFieldValuesDialog
 
     End Sub
 
-    Private Sub ListView_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles FieldsListView.SelectedIndexChanged
+    Private Sub FieldsListView_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles FieldsListView.SelectedIndexChanged
 
         ' Edits reach a row only while exactly one row is selected.
         DummyTextBox.Enabled = FieldsListView.SelectedItems.Count = 1
@@ -146,14 +146,14 @@ Public Class EditFieldValuesDialog
         Me.FieldsListView.SuspendLayout()
         Me.FieldsListView.Items.Clear()
 
-        For Each lstFld As FieldValue In _fieldValueList
+        For Each fieldValue As FieldValue In _fieldValueList
 
             'Add the name of the meta data field
-            Dim item As ListViewItem = New ListViewItem(lstFld.Name)
+            Dim item As ListViewItem = New ListViewItem(fieldValue.Name)
 
             'Add the value of the meta data field
-            item.SubItems.Add(lstFld.Value)
-            item.Tag = lstFld
+            item.SubItems.Add(fieldValue.Value)
+            item.Tag = fieldValue
 
             Me.FieldsListView.Items.Add(item)
         Next

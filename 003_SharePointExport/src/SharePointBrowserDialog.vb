@@ -10,11 +10,11 @@ Public Class SharePointBrowserDialog
 #End Region
 
 #Region "Constructor"
-    Public Sub New(ByVal s As SharePointSite, ByVal d As SharePointDestination)
+    Public Sub New(ByVal site As SharePointSite, ByVal destination As SharePointDestination)
         InitializeComponent()
 
-        _selectedSite = s
-        _destination = d
+        _selectedSite = site
+        _destination = destination
 
         Dim sharePointList As SharePointListObject = _selectedSite.GetListCollection()
 

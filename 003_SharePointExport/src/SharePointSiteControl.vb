@@ -37,8 +37,8 @@ Public Class SharePointSiteControl
                 Dim SiteComboBoxItems As ComboBox.ObjectCollection = SiteComboBox.Items
                 SiteComboBoxItems.Clear()
                 If Not IsNothing(_siteCollection) Then
-                    For Each SharePointSite As SharePointSite In _siteCollection
-                        SiteComboBoxItems.Add(SharePointSite.Name)
+                    For Each site As SharePointSite In _siteCollection
+                        SiteComboBoxItems.Add(site.Name)
                     Next
                 End If
                 With SiteComboBoxItems

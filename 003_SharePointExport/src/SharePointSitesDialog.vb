@@ -32,7 +32,7 @@ Public Class SharePointSitesDialog
   ''' </summary>
   ''' <param name="sender">The source of the event.</param>
   ''' <param name="e">The <see cref="System.EventArgs"/> instance containing the event data.</param>
-  Private Sub ServicesDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+  Private Sub SharePointSitesDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
     Me.RefreshListView()
   End Sub
 

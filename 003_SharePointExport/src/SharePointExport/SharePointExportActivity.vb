@@ -198,8 +198,8 @@ Public Class SharePointExportActivity
             Me.TrackWarning(warning)
         Next
 
-        For Each errorV In firstResult.ErrorList
-            Me.TrackError(errorV)
+        For Each errorMessage In firstResult.ErrorList
+            Me.TrackError(errorMessage)
         Next
     End Sub
 
