@@ -19,8 +19,6 @@ Public Class DestinationOptionsControl
             ' The site is stored on the proxy as a serialized string and is read again on each
             ' access.
             Dim siteValue As String = CStr(CType(Context.Instance, SharePointExportActivityProxy).SharePointSite)
-            ObjectSerializer.Deserialize(Of SharePointSite)(siteValue)
-
             Return ObjectSerializer.Deserialize(Of SharePointSite)(siteValue)
         End Get
     End Property

@@ -196,7 +196,6 @@ Public Class SharePointSite
                             New FileCreationInformation() With {.ContentStream = documentStream, .Url = siteURL, .Overwrite = True}
 
                         Dim targetLibrary As List = clientContext.Web.Lists.GetByTitle(destination.LibraryName)
-                        Dim targetList As FieldCollection = targetLibrary.Fields
                         Dim uploadFile As File = targetLibrary.RootFolder.Files.Add(newFile)
                         clientContext.Load(uploadFile)
                         Dim listItem As ListItem = uploadFile.ListItemAllFields
@@ -234,9 +233,7 @@ Public Class SharePointSite
     ''' </summary>
     Private Function Credentials() As SharePointOnlineCredentials
         Dim securePassword = New SecureString()
-        Dim sr = Encryption.DecryptData(_password)
-        Dim chars() As Char = sr.ToCharArray
-        For Each c As Char In chars
+        For Each c As Char In Encryption.DecryptData(_password)
             securePassword.AppendChar(c)
         Next
         Return New SharePointOnlineCredentials(Encryption.DecryptData(_userName), securePassword)

@@ -301,7 +301,7 @@ Public Class SharePointExportActivity
             ' Success is true only when no error was recorded. This includes errors added by the
             ' export helpers, which catch their own exceptions instead of throwing. Warnings do
             ' not affect it.
-            taskResults.Success = If(taskResults.ErrorList.Count = 0, True, False)
+            taskResults.Success = (taskResults.ErrorList.Count = 0)
             results.Add(taskResults)
         End Sub
 
