@@ -5,7 +5,7 @@ Imports SharePointExport.SharePointExport
 Imports SharePointExport.SharePointExport.SharePointExport
 
 ''' <summary>
-''' The activity's run (SP10). The licence is never valid here, so the run stops at its check;
+''' The activity's run. The licence is never valid here, so the run stops at its check;
 ''' the export and upload steps behind it are started directly.
 ''' </summary>
 Public Class ServerTests
