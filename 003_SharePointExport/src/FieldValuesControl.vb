@@ -79,8 +79,7 @@ Public Class FieldValuesControl
                 For Each fieldValue As FieldValue In _fieldValues ' There are fields specified already
                     ' For Name "Title" and Value "Q3" this adds "\b Title:\b0   Q3 \line ", a bold
                     ' name, its value and a line break. Backslashes and braces are escaped for RTF.
-                    rtfText += "\b " & fieldValue.Name.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & ":\b0   " &
-                        fieldValue.Value.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & " \line "
+                    rtfText += "\b " & EscapeRtf(fieldValue.Name) & ":\b0   " & EscapeRtf(fieldValue.Value) & " \line "
                 Next
                 Me.PanelRichTextBox.Rtf = "{\rtf1\ansi " & rtfText & "}"
                 Me.PanelRichTextBox.Visible = True
@@ -91,6 +90,10 @@ Public Class FieldValuesControl
         End Try
         Me.ResumeLayout()
     End Sub
+
+    Private Shared Function EscapeRtf(ByVal text As String) As String
+        Return text.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+    End Function
 
     Private Sub SaveValue()
         Value = ObjectSerializer.Serialize(_fieldValues)
